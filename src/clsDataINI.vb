@@ -224,6 +224,58 @@ Public Class clsDataINI
     End Function
 
     ''' <summary>
+    ''' Reads back all that SaveInitialFile writes: the alert options into the main form's menu, the
+    ''' connection type and both port settings, DataPath and the recipient list. Returns False, with
+    ''' nothing read, when the file can't be loaded or its header isn't this program's settings file.
+    ''' </summary>
+    Public Function LoadInitialFile(ByVal PathInitialFile As String) As Boolean
+        Try
+            If Not LoadFileXML(PathInitialFile) Then Return False
+            If Not IsAvaliableTag("ZALDEDOR") OrElse ReadTag("ZALDEDOR", "HeaderFile", "Product") <> Product _
+               OrElse ReadTag("ZALDEDOR", "HeaderFile", "FileType") <> "Initial" _
+               OrElse Double.Parse(ReadTag("ZALDEDOR", "HeaderFile", "FileVersion"), clsFunc.f_Cul) > 1.1 Then
+                MessageBox.Show("This file isn't " & Product & " initial file.", "Warning - " & My.Forms.frmMain.ProgramName, _
+                MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Return False
+            End If
+
+            My.Forms.frmMain.tsmiSound.Checked = (ReadTag("Alarm_New_Message", "Sound") = "Enable")
+            My.Forms.frmMain.tsmiBall.Checked = (ReadTag("Alarm_New_Message", "BalloonTip") = "Enable")
+            Me.TypCon = [Enum].Parse(GetType(enmTypCon), ReadTag("PortCFG", "TypeCon"))
+            Me.USBComm = ReadTag("PortCFG", "USB", "USBComm")
+            ReadPortTag(Me.m_USB, "USB")
+            ReadPortTag(Me.m_Serial, "SerialPort")
+            Me.m_USB.TMOut = Integer.Parse(ReadTag("PortCFG", "TMOut"))
+            Me.m_Serial.TMOut = Me.m_USB.TMOut
+
+            Data.DataPath = ReadTag("ZALDEDOR", "DataPath")
+            Data.Recps.Clear()
+            For i As Integer = 0 To Integer.Parse(ReadTag("ZALDEDOR", "Recipient", "Number_of_Recipient")) - 1
+                Data.Recps.Add(ReadTag("ZALDEDOR", "Recipient", "Recp[@Order='" & i.ToString & "']", "Phone"))
+            Next
+            Return True
+        Catch ex As Exception
+            MessageBox.Show("Error! " & "Func LoadInitialFile: " & vbCrLf & "Filename: " & PathInitialFile & vbCrLf & ex.Message)
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' The values stand in the file as enum names, such as "_115200".
+    ''' </summary>
+    Private Sub ReadPortTag(ByVal objPort As clsPortConfig, ByVal strBlock As String)
+        With objPort
+            .isAutoBaudRate = (ReadTag("PortCFG", strBlock, "isAutoBaudRate") = "Enable")
+            .Comm = Byte.Parse(ReadTag("PortCFG", strBlock, "Comm"))
+            .BaudRate(clsPortConfig.enmMode.Direct) = [Enum].Parse(GetType(clsPortConfig.enmBaudRate), ReadTag("PortCFG", strBlock, "BaudRate"))
+            .DataBit(clsPortConfig.enmMode.Direct) = [Enum].Parse(GetType(clsPortConfig.enmDataLength), ReadTag("PortCFG", strBlock, "DataBit"))
+            .Parity = [Enum].Parse(GetType(clsPortConfig.enmParity), ReadTag("PortCFG", strBlock, "Parity"))
+            .StopBit(clsPortConfig.enmMode.Direct) = [Enum].Parse(GetType(clsPortConfig.enmStopBit), ReadTag("PortCFG", strBlock, "StopBit"))
+            .Flow(clsPortConfig.enmMode.Direct) = [Enum].Parse(GetType(clsPortConfig.enmFlow), ReadTag("PortCFG", strBlock, "Flow"))
+        End With
+    End Sub
+
+    ''' <summary>
     ''' Defaults to a serial connection. Both port configurations start at COM1, 115200 baud, 8
     ''' data bits, no parity, 1 stop bit and a 500 timeout.
     ''' </summary>

@@ -304,7 +304,7 @@ Public Class clsPortConfig
     ''' A Device rate that is not listed leaves the setting unchanged. CType does not
     ''' range-check ordinals.
     ''' </summary>
-    Property BaudRate(ByVal Mode As enmMode) As Integer
+    Default Property BaudRate(ByVal Mode As enmMode) As Integer
         Get
             Select Case Mode
                 Case enmMode.Control, enmMode.Direct

@@ -66,7 +66,7 @@ Partial Class frmConnect
         Me.btnTest = New System.Windows.Forms.Button()
         Me.cmbCon = New System.Windows.Forms.ComboBox()
         Me.tmrClr = New System.Windows.Forms.Timer(Me.components)
-        Me.SerialPort1 = New System.IO.Ports.SerialPort(Me.components)
+        Me.SerialPort1 = New PolledSerialPort(Me.components)
         Me.tmrDelayConnect = New System.Windows.Forms.Timer(Me.components)
         Me.tmrTmOut = New System.Windows.Forms.Timer(Me.components)
         Me.pnlBase.SuspendLayout()
@@ -633,7 +633,7 @@ Partial Class frmConnect
     Friend WithEvents tsslMain As System.Windows.Forms.StatusStrip
     Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents tmrClr As System.Windows.Forms.Timer
-    Friend WithEvents SerialPort1 As System.IO.Ports.SerialPort
+    Friend WithEvents SerialPort1 As PolledSerialPort
     Friend WithEvents txtTMOut As System.Windows.Forms.TextBox
     Friend WithEvents tbpDebug As System.Windows.Forms.TabPage
     Friend WithEvents btnClear As System.Windows.Forms.Button

@@ -25,6 +25,31 @@ Public Class frmConnect
     ''' </summary>
     Private port As clsPortConfig
     Private frmPortUSB1 As frmPortUSB
+
+    Public Sub New()
+        InitializeComponent()
+        InitialFileName = "RalnoBex_Initial.xml"
+        PathInitialFile = frmMain.GetAppPath() & "\" & InitialFileName
+        dataINI = New clsDataINI
+        dataINI.LoadInitialFile(PathInitialFile)
+        port = dataINI.Serial
+        ' Six baud rates in enmBaudRate order, and the twelve line settings: 8 then 7 data bits,
+        ' each with no, odd and even parity, each with 1 then 2 stop bits. Index 0 is 8N1.
+        portBaud = New clsPortConfig(5) {}
+        For i As Integer = 0 To 5
+            portBaud(i) = New clsPortConfig
+            portBaud(i).BaudRate(clsPortConfig.enmMode.Direct) = i
+        Next
+        portDaPaSp = New clsPortConfig(11) {}
+        For i As Integer = 0 To 11
+            portDaPaSp(i) = New clsPortConfig
+            portDaPaSp(i).DataBit(clsPortConfig.enmMode.Direct) = i \ 6
+            portDaPaSp(i).Parity = (i \ 2) Mod 3
+            portDaPaSp(i).StopBit(clsPortConfig.enmMode.Direct) = i Mod 2
+        Next
+        frmPortUSB1 = New frmPortUSB
+        RefreshInitialControl()
+    End Sub
     ''' <summary>
     ''' The combo index also selects the tab page. This relies on the combo order USB, Serial
     ''' matching the first two tab pages and the enmTypCon values. A height of 85 shows only the top
@@ -1603,7 +1628,85 @@ Public Class frmConnect
         End Try
     End Sub
 
-    Private Sub frmConnect_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    ''' <summary>
+    ''' A new config from the Serial tab's controls. The port number is the chosen one, or the stored
+    ''' one while none is listed.
+    ''' </summary>
+    Private Function GetPortFromCTRL() As clsPortConfig
+        Dim objPort As New clsPortConfig
+        With objPort
+            .Comm = IIf(cmbSrlComm.Text = "", dataINI.Serial.Comm, cmbSrlComm.Text)
+            .TMOut = Integer.Parse(txtTMOut.Text)
+            .BaudRate(clsPortConfig.enmMode.Control) = cmbBaudrate.SelectedIndex
+            .DataBit(clsPortConfig.enmMode.Control) = cmbDataBit.SelectedIndex
+            .Parity = cmbParity.SelectedIndex
+            .StopBit(clsPortConfig.enmMode.Control) = cmbStopBit.SelectedIndex
+            .Flow(clsPortConfig.enmMode.Control) = cmbFlow.SelectedIndex
+            .isAutoBaudRate = chkAutoBaud.Checked
+        End With
+        Return objPort
+    End Function
+    Private Function SaveInitialControl() As Boolean
+        Try
+            dataINI.TypCon = cmbCon.SelectedIndex
+            dataINI.Serial = GetPortFromCTRL()
+            Return True
+        Catch ex As Exception
+            ShowTssl("Error! Func SaveInitialControl : " & ex.Message)
+            Return False
+        End Try
+    End Function
+    ''' <summary>
+    ''' Writes the line settings with their 3GPP TS 27.007 values: +ICF format 1 to 6 (8 or 7 data
+    ''' bits with 2 stop bits, parity and 1 stop bit, or 1 stop bit) and parity 0 odd or 1 even,
+    ''' +IFC 0 none or 2 RTS/CTS, and +IPR the rate or 0 for autobaud. Parity with 2 stop bits has no
+    ''' format.
+    ''' </summary>
+    Private Function SetModemConfig(ByVal newConfig As clsPortConfig) As Boolean
+        Dim intFormat As Integer = IIf(newConfig.DataBit(clsPortConfig.enmMode.Device) = 8, 0, 3)
+        If newConfig.Parity = clsPortConfig.enmParity.None Then
+            intFormat += IIf(newConfig.StopBit(clsPortConfig.enmMode.Device) = 2, 1, 3)
+        ElseIf newConfig.StopBit(clsPortConfig.enmMode.Device) = 1 Then
+            intFormat += 2
+        Else
+            ShowTssl("Can't write parity with 2 stop bits.")
+            Return False
+        End If
+        Dim strICF As String = "AT+ICF=" & intFormat & IIf(newConfig.Parity = clsPortConfig.enmParity.None, "", "," & (newConfig.Parity - 1))
+        Dim strIFC As String = IIf(newConfig.Flow(clsPortConfig.enmMode.Direct) = clsPortConfig.enmFlow.hardware, "AT+IFC=2,2", "AT+IFC=0,0")
+        Dim strIPR As String = "AT+IPR=" & IIf(newConfig.isAutoBaudRate, 0, newConfig.BaudRate(clsPortConfig.enmMode.Device))
+        For Each strSend As String In New String() {strICF, strIFC, strIPR, "AT&W"}
+            If Not SendCommand(strSend, 1000).EndsWith(vbCrLf & "OK" & vbCrLf) Then
+                ShowTssl("Error! Func SetModemConfig : Can't set " & Chr(34) & strSend & Chr(34) & ".")
+                Return False
+            End If
+        Next
+        port = newConfig
+        dataINI.Serial = newConfig
+        Return True
+    End Function
+    ''' <summary>
+    ''' Shows the modem's +IPR, +IFC and +ICF values in the Serial tab, the reverse of SetModemConfig.
+    ''' </summary>
+    Private Function DisPlayControl(ByVal strIPR As String, ByVal strIFC As String, ByVal strICF As String) As Boolean
+        Dim a_ICF As String() = strICF.Trim.Split(","c)
+        Dim intFormat As Integer = Integer.Parse(a_ICF(0))
+        Dim intParity As Integer = IIf(a_ICF.Length > 1, a_ICF(a_ICF.Length - 1), 0)
+        Dim intBaud As Integer = cmbBaudrate.Items.IndexOf(strIPR.Trim)
+        ' Formats 2 and 5 carry parity, 0 odd or 1 even. Mark and space parity can't be shown.
+        Dim bolParity As Boolean = (intFormat = 2 Or intFormat = 5)
+        If intFormat < 1 Or intFormat > 6 Or (bolParity And intParity > 1) Then Return False
+        If (intBaud = -1 And strIPR.Trim <> "0") Or (strIFC.Trim <> "0,0" And strIFC.Trim <> "2,2") Then Return False
+        chkAutoBaud.Checked = (strIPR.Trim = "0")
+        If intBaud <> -1 Then cmbBaudrate.SelectedIndex = intBaud
+        cmbFlow.SelectedIndex = IIf(strIFC.Trim = "2,2", 1, 0)
+        cmbDataBit.SelectedIndex = IIf(intFormat > 3, 1, 0)
+        cmbStopBit.SelectedIndex = IIf(intFormat = 1 Or intFormat = 4, 1, 0)
+        cmbParity.SelectedIndex = IIf(bolParity, intParity + 1, 0)
+        Return True
+    End Function
+
+    Private Sub frmConnect_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         If Not SaveInitialControl() Then
             MessageBox.Show("Can't save initial control.", "Error! - " + frmMain.ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -744,7 +744,7 @@ LabelCloseAll:
 #End Region
 
 
-    Private Function LoadDataFile(ByVal path As String) As Collection
+    Friend Function LoadDataFile(ByVal path As String) As Collection
         Dim xcolSMSs As New Collection
         If System.IO.File.Exists(path) Then
             Dim utf8WithoutBom As System.Text.Encoding = System.Text.Encoding.GetEncoding("windows-874")
@@ -817,10 +817,10 @@ LabelCloseAll:
                     MessageBox.Show(String.Format(xmsg, ofdl1.FileName), "Error - " & ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
-                a_Path = ofdl1.FileName.Split("\")
+                a_Path = ofdl1.FileName.Split(IO.Path.DirectorySeparatorChar)
 
 
-                ' A path with no backslash returns quietly.
+                ' A path with no directory separator returns quietly.
                 If a_Path.Length < 2 Then Exit Sub
 
                 ' The viewer reads a copy in the program folder, not the selected file. The copy
