@@ -26,6 +26,9 @@ Public Class frmMain
 
     Private Sub tsmiSetComm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiSetComm.Click
         frmCon.ShowDialog()
+        ' Closing frmCon only hides it. Mono enables the forms that a modal dialog disabled only
+        ' when the dialog is closed, so the window is enabled here again.
+        Me.Enabled = True
     End Sub
 
     ''' <summary>

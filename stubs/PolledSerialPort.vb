@@ -1,5 +1,7 @@
-' Stand-in for the DataReceived event of the framework's SerialPort, which Mono never raises.
-' While the port is open, a background poll raises DataReceived whenever bytes wait to be read.
+' Stand-in for two parts of the framework's SerialPort that Mono lacks: Mono never raises
+' DataReceived, and its ReadExisting waits for data when none waits, where the framework's returns
+' at once. While the port is open, a background poll raises DataReceived whenever bytes wait to be
+' read, and ReadExisting gives "" when nothing waits.
 Imports System.ComponentModel
 Imports System.IO.Ports
 Imports System.Reflection
@@ -24,6 +26,11 @@ Public Class PolledSerialPort
         poll.IsBackground = True
         poll.Start()
     End Sub
+
+    Public Shadows Function ReadExisting() As String
+        If BytesToRead = 0 Then Return ""
+        Return MyBase.ReadExisting()
+    End Function
 
     Private Sub PollWhileOpen()
         Dim args As SerialDataReceivedEventArgs = CType(Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Object() {SerialData.Chars}, Nothing), SerialDataReceivedEventArgs)

@@ -5,10 +5,11 @@
 # libc's abs, which answers success, and every other serial function to Mono's helper as before.
 set -e
 helper=libMonoPosixHelper.so
-entries=""
+# Mono reads the entries last to first, and takes the first one's library for the functions that
+# no entry names, so set_signal's entry comes first.
+entries="<dllentry dll=\"libc.so.6\" name=\"set_signal\" target=\"abs\"/>"
 for f in open_serial read_serial poll_serial write_serial close_serial set_attributes \
          get_bytes_in_buffer discard_buffer get_signals breakprop is_baud_rate_legal; do
   entries="$entries<dllentry dll=\"$helper\" name=\"$f\" target=\"$f\"/>"
 done
-entries="$entries<dllentry dll=\"libc.so.6\" name=\"set_signal\" target=\"abs\"/>"
 sed "s#</configuration>#<dllmap dll=\"MonoPosixHelper\" os=\"!windows\">$entries</dllmap>\n</configuration>#" /etc/mono/config > "$1"

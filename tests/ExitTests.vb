@@ -23,6 +23,7 @@ Public Class ExitTests
         Dim folder As String = Path.Combine(Path.GetTempPath(), "RalnoBex-" & item)
         Directory.CreateDirectory(folder)
         Ui.Run(Sub()
+                   Ui.Main.tcn1.SelectedIndex = 1
                    Ui.Main.txtRecp.Text = "08" & Now.Ticks Mod 100000000
                    Ui.Main.btnAddRecp.PerformClick()
                End Sub)

@@ -158,8 +158,11 @@ Public Class MainWindowTests
     Private Shared Sub ClickUntilShown(ByVal main As RalnoBex.frmMain, ByVal click As Action)
         For i As Integer = 1 To 2
             Ui.Run(click)
-            Threading.Thread.Sleep(1000)
-            If Ui.Run(Function() main.Visible) Then Return
+            Dim limit As Date = Now.AddSeconds(3)
+            Do Until Now > limit
+                If Ui.Run(Function() main.Visible) Then Return
+                Threading.Thread.Sleep(100)
+            Loop
         Next
         Throw New Exception("The window did not come back.")
     End Sub

@@ -9,8 +9,6 @@ Imports System.Threading
 ''' </summary>
 Public Module Ui
     Private ReadOnly Host As Control = StartHost()
-    Private Busy As Integer
-    Private Failure As Exception
 
     Private Function StartHost() As Control
         Dim ready As New ManualResetEvent(False)
@@ -33,7 +31,10 @@ Public Module Ui
         Get
             Return Run(Function()
                            Dim form As RalnoBex.frmMain = RalnoBex.My.MyProject.Forms.frmMain
-                           If Not form.Visible Then form.Show()
+                           If Not form.Visible Then
+                               form.WindowState = FormWindowState.Normal
+                               form.Show()
+                           End If
                            Return form
                        End Function)
         End Get
@@ -48,25 +49,37 @@ Public Module Ui
         Return CType(Host.Invoke(getter), T)
     End Function
 
+    ''' <summary>A job started on the forms' thread: done when it ended, with what it threw.</summary>
+    Private Class Job
+        Public Done As Boolean
+        Public Failure As Exception
+    End Class
+
+    Private ReadOnly Jobs As New Stack(Of Job)
+
     ''' <summary>Starts on the forms' thread and returns at once, for a click that opens a dialog.</summary>
     Public Sub Start(ByVal action As Action)
-        Interlocked.Increment(Busy)
+        Dim started As New Job
+        Jobs.Push(started)
         Host.BeginInvoke(New Action(Sub()
                                         Try
                                             action()
                                         Catch ex As Exception
-                                            Failure = ex
+                                            started.Failure = ex
                                         Finally
-                                            Interlocked.Decrement(Busy)
+                                            Threading.Volatile.Write(started.Done, True)
                                         End Try
                                     End Sub))
     End Sub
 
-    ''' <summary>Waits until what Start began has ended, and rethrows what it threw.</summary>
+    Private Function Ended() As Boolean
+        Return Threading.Volatile.Read(Jobs.Peek().Done)
+    End Function
+
+    ''' <summary>Waits until the newest job that Start began has ended, and rethrows what it threw.</summary>
     Public Sub Finish(Optional ByVal seconds As Integer = 60)
-        WaitFor(Function() Busy = 0, seconds, "the job to end")
-        Dim ex As Exception = Failure
-        Failure = Nothing
+        WaitFor(AddressOf Ended, seconds, "the job to end")
+        Dim ex As Exception = Jobs.Pop().Failure
         If ex IsNot Nothing Then Throw New Exception("The job threw.", ex)
     End Sub
 
@@ -119,6 +132,19 @@ Public Module Ui
                 all.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open" Or b.Text.Replace("&", "") = "Save").PerformClick()
             End Sub)
     End Sub
+
+    ''' <summary>Answers with OK each message box that shows until the job ends, and gives them, " | " between.</summary>
+    Public Function MessagesUntilDone(Optional ByVal seconds As Integer = 60) As String
+        Dim shown As New List(Of String)
+        Dim isBox As Func(Of Boolean) = Function() Run(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm"))
+        Do
+            WaitFor(Function() Ended() OrElse isBox(), seconds, "the job to end")
+            If Not isBox() Then Exit Do
+            shown.Add(Message())
+        Loop
+        Finish()
+        Return String.Join(" | ", shown)
+    End Function
 
     ''' <summary>Answers a modal dialog with a result, after the setting the user makes in it.</summary>
     Public Sub Answer(ByVal form As Form, ByVal result As DialogResult, Optional ByVal setting As Action = Nothing)

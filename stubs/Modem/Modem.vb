@@ -70,18 +70,28 @@ Module Modem
 
     Private Sub AddToRegistry(ByVal name As String, ByVal usb As Boolean, ByVal index As Integer)
         Dim serialComm As RegistryKey = Registry.LocalMachine.CreateSubKey(SerialCommKey)
+        ' Closing a key writes it at once, for the program to read.
         If usb Then
             serialComm.SetValue("\Device\USBSER00" & index, name)
             Dim device As RegistryKey = Registry.LocalMachine.CreateSubKey(USBKey & "\" & (index + 1))
             device.SetValue("Mfg", "ZALDEDOR GSM Modem")
-            device.CreateSubKey("Device Parameters").SetValue("PortName", name)
+            Dim parameters As RegistryKey = device.CreateSubKey("Device Parameters")
+            parameters.SetValue("PortName", name)
+            parameters.Close()
+            device.Close()
         Else
             serialComm.SetValue("\Device\Serial" & index, name)
         End If
+        serialComm.Close()
     End Sub
 
+    ''' <summary>As when the modem is unplugged: its ports leave SERIALCOMM, which stays.</summary>
     Private Sub RemoveFromRegistry()
-        Registry.LocalMachine.DeleteSubKeyTree(SerialCommKey, False)
+        Dim serialComm As RegistryKey = Registry.LocalMachine.CreateSubKey(SerialCommKey)
+        For Each name As String In serialComm.GetValueNames()
+            serialComm.DeleteValue(name)
+        Next
+        serialComm.Close()
         Registry.LocalMachine.DeleteSubKeyTree(USBKey, False)
     End Sub
 
@@ -132,17 +142,21 @@ Module Modem
     Private Sub Serve(ByVal port As FileStream)
         Dim buffer(255) As Byte
         Dim command As New StringBuilder
-        Do
-            Dim count As Integer = port.Read(buffer, 0, buffer.Length)
-            For i As Integer = 0 To count - 1
-                If buffer(i) = 13 Then
-                    Answer(port, command.ToString())
-                    command.Clear()
-                ElseIf buffer(i) <> 10 Then
-                    command.Append(ChrW(buffer(i)))
-                End If
-            Next
-        Loop
+        Try
+            Do
+                Dim count As Integer = port.Read(buffer, 0, buffer.Length)
+                For i As Integer = 0 To count - 1
+                    If buffer(i) = 13 Then
+                        Answer(port, command.ToString())
+                        command.Clear()
+                    ElseIf buffer(i) <> 10 Then
+                        command.Append(ChrW(buffer(i)))
+                    End If
+                Next
+            Loop
+        Catch ex As IOException
+            ' socat has ended: the modem is unplugged.
+        End Try
     End Sub
 
     Private Sub Answer(ByVal port As FileStream, ByVal command As String)
