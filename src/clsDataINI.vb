@@ -225,8 +225,8 @@ Public Class clsDataINI
 
     ''' <summary>
     ''' Reads back all that SaveInitialFile writes: the alert options into the main form's menu, the
-    ''' connection type and both port settings, DataPath and the recipient list. Returns False, with
-    ''' nothing read, when the file can't be loaded or its header isn't this program's settings file.
+    ''' connection type and both port settings, DataPath and the recipient list. Returns False when the
+    ''' file can't be loaded, its header isn't this program's settings file, or a value can't be read.
     ''' </summary>
     Public Function LoadInitialFile(ByVal PathInitialFile As String) As Boolean
         Try
