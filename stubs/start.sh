@@ -19,7 +19,7 @@ port=COM7; [ "$kind" = serial ] || port=COM8
 while [ ! -e "$port" ] && kill -0 $modem 2>/dev/null; do sleep 0.2; done
 mono RalnoBex.exe &
 program=$!
-trap 'exec 3>&-; kill $program 2>/dev/null; wait $modem 2>/dev/null; rm -f modem.in' EXIT
+trap 'exec 3>&-; kill $program 2>/dev/null || true; wait $modem 2>/dev/null || true; rm -f modem.in' EXIT
 while kill -0 $program 2>/dev/null && kill -0 $modem 2>/dev/null; do
   if read -r -t 1 line; then echo "$line" >&3; elif [ $? -le 128 ]; then sleep 1; fi
 done
