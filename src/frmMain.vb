@@ -414,9 +414,7 @@ Public Class frmMain
                 objReader.ReadLine() ' Read Header
 
                 Dim xFull As String = objReader.ReadToEnd
-                ' A String passed where Split expects Char gives only its first character, the
-                ' carriage return. Every line after the first therefore starts with a line feed.
-                Dim xLines As String() = xFull.Split(ControlChars.CrLf) 'Read all data
+                Dim xLines As String() = xFull.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None) 'Read all data
                 Dim xWords As String()
                 Dim xLine As String
                 For Each xLine In xLines
@@ -756,7 +754,7 @@ LabelCloseAll:
             Try
                 objReader.ReadLine() ' Read Header
                 Dim xFull As String = objReader.ReadToEnd
-                Dim xLines As String() = xFull.Split(ControlChars.CrLf) 'Read all data
+                Dim xLines As String() = xFull.Split(New String() {vbCrLf, vbLf}, StringSplitOptions.None) 'Read all data
                 Dim xWords As String()
                 Dim xLine As String
                 For Each xLine In xLines

@@ -62,7 +62,9 @@ Public Class ConnectTests
         Dim main As RalnoBex.frmMain = Ui.Main
         Dim folder As String = DataFolder()
         Dim today As String = Path.Combine(folder, Now.ToString("yyyy-MM-dd") & ".csv")
-        File.WriteAllText(today, "Date/Time,Sender,Message" & vbCrLf & Now.ToString("yyyy\/MM\/dd HH:mm:ss") & ",""0811111111"",""Saved before""" & vbCrLf, Thai)
+        ' Two saved messages, each line ending in a line feed as WriteLine ends it under Mono.
+        Dim saved As String = Now.ToString("yyyy\/MM\/dd HH:mm:ss")
+        File.WriteAllText(today, "Date/Time,Sender,Message" & vbLf & saved & ",""0822222222"",""Saved first, tank 3""" & vbLf & saved & ",""0811111111"",""Saved before""" & vbLf, Thai)
         Ui.Run(Sub()
                    main.Data.Recps.Clear()
                    main.Data.Recps.Add("0811111111")
@@ -72,25 +74,27 @@ Public Class ConnectTests
             CloseSetup(Setup(True))
             Assert.Null(Connect(folder))
             Assert.Equal("Disconnect", Ui.Run(Function() main.tsbCon.Text))
+            Assert.Equal(2, Rows().Length)
             Assert.Equal({"0811111111", "Saved before"}, Rows()(0))
+            Assert.Equal({"0822222222", "Saved first, tank 3"}, Rows()(1))
 
             ' Each message comes in a package of its own, as the modem passes them on.
             modem.Tell("sms 0899999999 Not listed")
             Threading.Thread.Sleep(1000)
             modem.Tell("sms 0811111111 สวัสดี first")
-            Ui.WaitFor(Function() Rows().Length = 2, 20, "the first message")
+            Ui.WaitFor(Function() Rows().Length = 3, 20, "the first message")
             modem.Tell("sms 0811111111 second, with a comma")
-            Ui.WaitFor(Function() Rows().Length = 3, 20, "the second message")
+            Ui.WaitFor(Function() Rows().Length = 4, 20, "the second message")
             Assert.Equal({"0811111111", "second, with a comma"}, Rows()(0))
             Assert.Equal({"0811111111", "สวัสดี first"}, Rows()(1))
             Assert.EndsWith("alarm.wav", Ui.Run(Function() main.axwmp1.URL))
             Assert.True(Ui.Run(Function() Application.OpenForms.OfType(Of Form).Any(Function(f) f.Visible AndAlso f.GetType().Name = "BalloonWindow" AndAlso f.Text = "You have new messages.")))
 
             Dim lines As String() = File.ReadAllLines(today, Thai)
-            Assert.Equal(4, lines.Length)
+            Assert.Equal(5, lines.Length)
             Assert.Equal("Date/Time,Sender,Message", lines(0))
-            Assert.EndsWith(",""0811111111"",""สวัสดี first""", lines(2))
-            Assert.EndsWith(",""0811111111"",""second, with a comma""", lines(3))
+            Assert.EndsWith(",""0811111111"",""สวัสดี first""", lines(3))
+            Assert.EndsWith(",""0811111111"",""second, with a comma""", lines(4))
 
             Ui.Run(Sub() main.tsbCon.PerformClick())
             Assert.Equal("InActive", Ui.Run(Function() main.lblAct.Text))

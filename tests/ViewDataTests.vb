@@ -9,10 +9,11 @@ Public Class ViewDataTests
     Public Sub ViewData_ShowsEachMessageOfTheChosenFile_AndDropsItsCopy()
         Dim main As RalnoBex.frmMain = Ui.Main
         Dim file As String = Path.Combine(Path.GetTempPath(), "RalnoBex-" & Guid.NewGuid().ToString("N") & ".csv")
-        IO.File.WriteAllText(file, "Date/Time,Sender,Message" & vbCrLf &
-                             "2026/12/01 08:00:00,""0811111111"",""Good morning""" & vbCrLf &
-                             "2026/12/01 09:30:00,""0822222222"",""Stock: 5 boxes, 2 crates, 1 pallet""" & vbCrLf &
-                             "2026/12/01 17:45:10,""0811111111"",""สวัสดี""" & vbCrLf, Encoding.GetEncoding("windows-874"))
+        ' Written as SaveDataFile writes it here: WriteLine ends each line in a line feed under Mono.
+        IO.File.WriteAllText(file, "Date/Time,Sender,Message" & vbLf &
+                             "2026/12/01 08:00:00,""0811111111"",""Good morning""" & vbLf &
+                             "2026/12/01 09:30:00,""0822222222"",""Stock: 5 boxes, 2 crates, 1 pallet""" & vbLf &
+                             "2026/12/01 17:45:10,""0811111111"",""สวัสดี""" & vbLf, Encoding.GetEncoding("windows-874"))
         Dim copy As String = Path.Combine(RalnoBex.frmMain.GetAppPath(), "DataTempFile.csv")
 
         Ui.Start(Sub() main.tsbView.PerformClick())
