@@ -1,5 +1,4 @@
 Imports System.Linq
-Imports System.Text
 
 ''' <summary>The Setting Connection dialog's jobs, through the modem stand-in.</summary>
 <Collection("Forms")>
@@ -9,10 +8,6 @@ Public Class SetupTests
     Private Shared Function Click(ByVal button As Button) As String
         Ui.Start(Sub() button.PerformClick())
         Return Ui.MessagesUntilDone()
-    End Function
-
-    Private Shared Function Ucs2(ByVal text As String) As String
-        Return String.Concat(Encoding.BigEndianUnicode.GetBytes(text).Select(Function(b) b.ToString("X2")))
     End Function
 
     <Theory>
@@ -147,12 +142,12 @@ Public Class SetupTests
         Assert.Equal(caption & answer, DebugClick(name, answer, Nothing))
     End Sub
 
-    ''' <summary>These show the answer as it comes between the quotes, UCS2 hex from at+cusd.</summary>
+    ''' <summary>These show the answer as it comes between the quotes: the network sends them plain text.</summary>
     <Theory>
     <InlineData("btnMoneyAIS", "Check Money: ")>
     <InlineData("btnAdsAIS", "check additional service: ")>
     Public Sub DebugButton_ShowsTheAnswerAsItComes(ByVal name As String, ByVal caption As String)
-        Assert.Equal(caption & Ucs2(ShortAnswer), DebugClick(name, ShortAnswer, Nothing))
+        Assert.Equal(caption & ShortAnswer, DebugClick(name, ShortAnswer, Nothing, "text"))
     End Sub
 
     <Fact>
@@ -163,9 +158,10 @@ Public Class SetupTests
     End Sub
 
     ''' <summary>Clicks a Debug-tab button, answers what comes first, and gives the last message.</summary>
-    Private Shared Function DebugClick(ByVal name As String, ByVal answer As String, ByVal first As Action) As String
+    Private Shared Function DebugClick(ByVal name As String, ByVal answer As String, ByVal first As Action, Optional ByVal coding As String = "ucs2") As String
         Using modem As New ModemStandIn("serial")
             modem.Tell("answer " & answer)
+            modem.Tell("coding " & coding)
             Dim con As RalnoBex.frmConnect = ConnectTests.Setup(True)
             Dim button As Button = CType(con.GetType().GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(con), Button)
             Ui.Run(Sub() con.tbcCon.SelectedTab = con.tbpDebug)

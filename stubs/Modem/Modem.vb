@@ -8,6 +8,8 @@
 '   answer <text>        the text of the next USSD answers and +CMT messages
 '   sim <state>          what AT+CPIN? reports (READY, SIM PIN, ...)
 '   signal <n>           the first value AT+CSQ reports
+'   coding ucs2|text     how the next USSD answers go: UCS2 hex with 72 (the default), or the
+'                        plain text with 15, as a network sends plain text
 '   silent on|off        no answer at all, as when no modem is plugged in
 '   sms <sender> <text>  sends a message as a +TEXTSMS: package, with the time of sending
 '   quit                 ends it, as the end of the input does
@@ -27,6 +29,7 @@ Module Modem
     Private SimState As String = "READY"
     Private Signal As String = "20"
     Private AnswerText As String = "Your balance is 100 Baht."
+    Private Coding As String = "ucs2"
     Private IPR As String = "115200"
     Private ICF As String = "3"
     Private IFC As String = "0,0"
@@ -103,6 +106,7 @@ Module Modem
                 Case "answer" : AnswerText = rest
                 Case "sim" : SimState = rest
                 Case "signal" : Signal = rest
+                Case "coding" : Coding = rest
                 Case "silent" : Silent = (rest = "on")
                 Case "sms"
                     Dim sender As String = rest.Split(" "c)(0)
@@ -215,7 +219,11 @@ Module Modem
                 IFC = command.Substring(7)
                 Return OK
             Case upper Like "AT+CUSD=1,""*"""
-                later = vbCrLf & "+CUSD: 0,""" & Ucs2(AnswerText) & """,72" & vbCrLf
+                If Coding = "text" Then
+                    later = vbCrLf & "+CUSD: 0,""" & AnswerText & """,15" & vbCrLf
+                Else
+                    later = vbCrLf & "+CUSD: 0,""" & Ucs2(AnswerText) & """,72" & vbCrLf
+                End If
                 If CmtOn Then later &= ChrW(0) & Cmt()
                 Return OK
             Case upper Like "ATD?*"
