@@ -120,20 +120,20 @@ Public Class clsData
 
             Value = ReadTag("ZALDEDOR", "HeaderFile", "Version")
             ' A version that cannot be parsed throws, and the outer Catch returns False without
-            ' showing a message.
-            tempValue = Double.Parse(Value)
+            ' showing a message. ExportRecpFile writes it with a point, whatever the culture.
+            tempValue = Double.Parse(Value, clsFunc.f_Cul)
             ' Only versions up to 1 are accepted. ExportRecpFile writes "1.0", which passes.
             If tempValue > 1 Then
                 MessageBox.Show("This program isn't support version " & tempValue.ToString & ".", "Warning - " & frmMain.ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return False
             End If
 
-            ' The list is cleared only after the header checks pass, so a rejected file leaves the
-            ' old list in place.
-            m_Recps.Clear()
             NumberOfRecipient = 0
             ReadTemp = New String() {"ZALDEDOR", "Recipient", "Number_of_Recipient"}
             NumberOfRecipient = Integer.Parse(ReadTag(ReadTemp))
+            ' The list is cleared only after the header checks and the count pass, so a rejected
+            ' file leaves the old list in place.
+            m_Recps.Clear()
 
             text = ""
             For i As Integer = 0 To NumberOfRecipient - 1

@@ -28,7 +28,7 @@ Public Class clsFunc
         Dim Count2result As Byte
 
         Dim StartByte_Text As Integer
-        Dim TextCount As Byte
+        Dim TextCount As Integer
         Dim TextUniCode As String
 
 
@@ -419,6 +419,7 @@ Public Class clsPortConfig
                 Case enmMode.Control
                     Select Case value
                         Case 0 : m_Flow = enmFlow.none
+                        Case -1 : m_Flow = enmFlow.XonXoff
                         Case 1 : m_Flow = enmFlow.hardware
                     End Select
                 Case enmMode.Direct, enmMode.Device

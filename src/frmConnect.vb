@@ -488,12 +488,14 @@ Public Class frmConnect
     End Function
     ''' <summary>
     ''' The same button starts a scan and, by its text, stops one. A click while scanning only
-    ''' changes the text, and ScanBaudRate notices the change after its next DoEvents.
+    ''' changes the text, and ScanBaudRate notices the change after its next DoEvents. pnlBase stays
+    ''' enabled for that click, so the other commands are disabled while the scan runs.
     ''' </summary>
     Private Sub btnScan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnScan.Click
         If btnScan.Text = "Auto Scan" Then
             Me.Cursor = Cursors.WaitCursor
             btnScan.Text = "Stop AutoScan"
+            btnTest.Enabled = False : btnAns.Enabled = False : btnSignal.Enabled = False : btnSet.Enabled = False : tbpDebug.Enabled = False
             Try
                 If ScanBaudRate() Then
                     ' btnScan stays disabled while ReadCnf runs so it cannot be clicked then. The
@@ -512,6 +514,7 @@ Public Class frmConnect
                 ClosePort()
                 btnScan.Text = "Auto Scan"
                 btnScan.Enabled = True
+                btnTest.Enabled = True : btnAns.Enabled = True : btnSignal.Enabled = True : btnSet.Enabled = True : tbpDebug.Enabled = True
                 Me.Cursor = Cursors.Default
             End Try
         ElseIf btnScan.Text = "Stop AutoScan" Then
@@ -537,7 +540,7 @@ Public Class frmConnect
             ' Long commands are cut to 100 characters only for the status label. The full command
             ' still goes to the port and to txtRead.
             If strOut.Length > 100 Then
-                strRead = strOut.Substring(1, 100)
+                strRead = strOut.Substring(0, 100)
             Else
                 strRead = strOut
             End If

@@ -171,6 +171,15 @@ Public Class frmMain
 #Region "Receive SMS"
 
     Private Sub SerialPort1_DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
+        ' DataReceived fires off the UI thread, so the handler runs again on the UI thread, where
+        ' the timers, the grid and the data path are. BeginInvoke does not wait for it, so a
+        ' Disconnect that closes the port meanwhile can't deadlock with this thread.
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New IO.Ports.SerialDataReceivedEventHandler(AddressOf SerialPort1_DataReceived), New Object() {sender, e})
+            Exit Sub
+        End If
+        ' A call that was queued before Disconnect finds the port closed and the delegates gone.
+        If thdRefreshDebugDelegate Is Nothing Then Exit Sub
         ' Turning the timer off and on restarts its 5 second count with every chunk. If no full
         ' package arrives in that time, mtimer2_Tick empties the buffer.
         mtimer2.Enabled = False
@@ -181,28 +190,30 @@ Public Class frmMain
         Dim data_received As String = frmCon.SerialPort1.ReadExisting()
         mReceived = mReceived & data_received
         mLasttime = Now
-        ' DataReceived fires off the UI thread, so the debug text is marshalled through Invoke.
         ' The delegate is set before this handler is attached in tsbCon_Click.
         Me.Invoke(thdRefreshDebugDelegate, New Object() {vbCrLf & "[" & mLasttime.TimeOfDay.ToString & "] " & data_received})
         ' Chunks build up in mReceived until a "+TEXTSMS: " header and a later CRLF are both
-        ' present. Until then the handler returns and waits for more data.
-        startat = mReceived.IndexOf("+TEXTSMS: ")
-        If startat < 0 Then Exit Sub
+        ' present. Until then the handler returns and waits for more data. One chunk may hold
+        ' several packages, so each is taken in turn.
+        Do
+            startat = mReceived.IndexOf("+TEXTSMS: ")
+            If startat < 0 Then Exit Sub
 
-        ' The search starts 10 characters past the header, so it finds the CRLF that ends this
-        ' package, not one inside the header.
-        stopat = mReceived.IndexOf(vbCrLf, startat + 10)
-        If stopat < 0 Then Exit Sub
-        ' A complete package stops the timeout so the Tick handler does not clear the buffer.
-        mtimer2.Enabled = False
-        ' The package runs from the header up to, but not including, the CRLF.
-        mPackage = mReceived.Substring(startat, stopat - startat)
+            ' The search starts 10 characters past the header, so it finds the CRLF that ends this
+            ' package, not one inside the header.
+            stopat = mReceived.IndexOf(vbCrLf, startat + 10)
+            If stopat < 0 Then Exit Sub
+            ' The package runs from the header up to, but not including, the CRLF.
+            mPackage = mReceived.Substring(startat, stopat - startat)
 
-        ' The whole buffer is cleared once a package is taken.
-        mReceived = ""
-        ' RaiseEvent calls the handler at once on this same serial-port thread. That is why
-        ' frmMain_SMS_incomming must use Invoke to reach the grid.
-        RaiseEvent SMS_incomming(mPackage)
+            ' The package and what came before it are taken out of the buffer; what follows may
+            ' begin the next package.
+            mReceived = mReceived.Substring(stopat + 2)
+            ' A complete package stops the timeout so the Tick handler does not clear the buffer,
+            ' unless part of another package is still waiting.
+            mtimer2.Enabled = (mReceived <> "")
+            RaiseEvent SMS_incomming(mPackage)
+        Loop
 
     End Sub
 
@@ -279,24 +290,29 @@ Public Class frmMain
         Dim NewSMS As New clsSMS
 
         ' Drops the ten-character "+TEXTSMS: " prefix. The rest is split on ChrW(31) into sender,
-        ' timestamp and message text, in that order. A package with fewer than three fields throws
-        ' here on the serial thread.
-        xpackage = xpackage.Substring(10)
-        Dim xarr As String() = xpackage.Split(ChrW(31))
-        Dim msgtext As String = xarr(2)
-        Dim d As String = xarr(1)
-        ' The timestamp is split on '/', ',', ':' and '+'. That gives year, month, day, hour,
-        ' minute and second in elements 0 to 5. Element 6, after the '+', is never read, so the
-        ' time is taken as local.
-        Dim ddate As String() = d.Split(New Char() {"/"c, ","c, ":"c, "+"c})
+        ' timestamp and message text, in that order. A package with fewer than three fields or an
+        ' odd timestamp is logged and dropped.
+        Try
+            xpackage = xpackage.Substring(10)
+            Dim xarr As String() = xpackage.Split(ChrW(31))
+            Dim msgtext As String = xarr(2)
+            Dim d As String = xarr(1)
+            ' The timestamp is split on '/', ',', ':' and '+'. That gives year, month, day, hour,
+            ' minute and second in elements 0 to 5. Element 6, after the '+', is never read, so the
+            ' time is taken as local.
+            Dim ddate As String() = d.Split(New Char() {"/"c, ","c, ":"c, "+"c})
 
-        ' The year field has two digits and is added to 2000, so 25 becomes 2025.
-        Dim xDateTime As New Date(2000 + Int32.Parse(ddate(0)), CInt(ddate(1)), CInt(ddate(2)), CInt(ddate(3)), CInt(ddate(4)), CInt(ddate(5)))
-        ' Line breaks inside the message become spaces. This keeps each SMS on one CSV line, which
-        ' both LoadDataFile overloads depend on.
-        NewSMS.Message = clsFunc.DecodeUnicodeToAscii(msgtext).Replace(vbCrLf, " ")
-        NewSMS.DateTime = xDateTime
-        NewSMS.Sender = xarr(0).TrimStart("+"c)
+            ' The year field has two digits and is added to 2000, so 25 becomes 2025.
+            Dim xDateTime As New Date(2000 + Int32.Parse(ddate(0)), CInt(ddate(1)), CInt(ddate(2)), CInt(ddate(3)), CInt(ddate(4)), CInt(ddate(5)))
+            ' Line breaks inside the message, CR LF or either alone, become spaces. This keeps each
+            ' SMS on one CSV line, which both LoadDataFile overloads depend on.
+            NewSMS.Message = clsFunc.DecodeUnicodeToAscii(msgtext).Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
+            NewSMS.DateTime = xDateTime
+            NewSMS.Sender = xarr(0).TrimStart("+"c)
+        Catch ex As Exception
+            Console.WriteLine("(" & Now.ToString & ") Bad SMS Package: " & ex.Message)
+            Exit Sub
+        End Try
 
         ' Only messages that Data.AcceptSMS passes are shown and saved.
         If Data.AcceptSMS(NewSMS) Then
@@ -547,6 +563,8 @@ LabelReady:
 
                 thdAddDgvSMSDelegate = Nothing
                 thdRefreshDebugDelegate = Nothing
+                ' The port is closed, so the timeout has nothing left to read.
+                mtimer2.Enabled = False
 
 
             End If

@@ -95,10 +95,31 @@ Public Class ConnectTests
             Assert.Equal("Date/Time,Sender,Message", lines(0))
             Assert.EndsWith(",""0811111111"",""สวัสดี first""", lines(3))
             Assert.EndsWith(",""0811111111"",""second, with a comma""", lines(4))
+            Ui.WaitFor(Function() Ui.Run(Function() main.ToolStripStatusLabel3.Text) = "", 10, "the status bar to clear")
 
-            Ui.Run(Sub() main.tsbCon.PerformClick())
+            ' A package with an odd time is dropped. Two that come while the window is busy arrive
+            ' in one chunk, and both are taken.
+            modem.Tell("sms 0811111111" & ChrW(31) & "xx odd time")
+            Ui.Start(Sub() Threading.Thread.Sleep(2000))
+            modem.Tell("sms 0811111111 third")
+            modem.Tell("sms 0811111111 fourth")
+            Ui.Finish()
+            Ui.WaitFor(Function() Rows().Length = 6, 20, "the third and fourth messages")
+            Assert.Equal({"0811111111", "fourth"}, Rows()(0))
+            Assert.Equal({"0811111111", "third"}, Rows()(1))
+
+            ' Disconnect while a message waits for the busy window.
+            Ui.Start(Sub()
+                         Threading.Thread.Sleep(1500)
+                         main.tsbCon.PerformClick()
+                     End Sub)
+            modem.Tell("sms 0811111111 at disconnect")
+            Ui.Finish()
             Assert.Equal("InActive", Ui.Run(Function() main.lblAct.Text))
             Assert.Equal("Connect", Ui.Run(Function() main.tsbCon.Text))
+            ' Past the 5 s receive timeout, nothing has read the closed port.
+            Threading.Thread.Sleep(6000)
+            Assert.False(Ui.Run(Function() Application.OpenForms.OfType(Of ThreadExceptionDialog).Any()))
         End Using
     End Sub
 

@@ -111,10 +111,18 @@ Public Class MainWindowTests
         Ui.Finish()
     End Sub
 
-    ''' <summary>Imports the file and gives the messages shown, in order.</summary>
-    Private Shared Function ImportFrom(ByVal file As String, ByVal messages As Integer) As String()
+    ''' <summary>Imports the file, in the culture if one is named, and gives the messages shown, in order.</summary>
+    Private Shared Function ImportFrom(ByVal file As String, ByVal messages As Integer, Optional ByVal culture As String = Nothing) As String()
         Dim main As RalnoBex.frmMain = Ui.Main
-        Ui.Start(Sub() main.tsmiImp.PerformClick())
+        Ui.Start(Sub()
+                     Dim before As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+                     If culture IsNot Nothing Then Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
+                     Try
+                         main.tsmiImp.PerformClick()
+                     Finally
+                         Threading.Thread.CurrentThread.CurrentCulture = before
+                     End Try
+                 End Sub)
         Ui.ChooseFile(file)
         Dim shown As New List(Of String)
         For i As Integer = 1 To messages
@@ -133,6 +141,11 @@ Public Class MainWindowTests
         Assert.Equal({"Information - RalnoBex: Import Recipient Complete."}, ImportFrom(file, 1))
         Assert.Equal({"0811111111", "0833333333"}, Recipients())
         Assert.Equal(2, Ui.Run(Function() Ui.Main.dgvRecp.RowCount))
+
+        ' Where the decimal separator is a comma, the file's version reads the same.
+        SetRecipients("0899999999")
+        Assert.Equal({"Information - RalnoBex: Import Recipient Complete."}, ImportFrom(file, 1, "de-DE"))
+        Assert.Equal({"0811111111", "0833333333"}, Recipients())
     End Sub
 
     <Theory>

@@ -38,6 +38,18 @@ Public Class SettingsTests
         again = Ui.Run(Function() New RalnoBex.frmConnect)
         Assert.Equal(0, Ui.Run(Function() again.cmbCon.SelectedIndex))
         Ui.Run(Sub() again.Dispose())
+
+        ' XonXoff, which the Flow list has no item for, is kept when the dialog closes.
+        Dim settings As String = Path.Combine(RalnoBex.frmMain.GetAppPath(), "RalnoBex_Initial.xml")
+        File.WriteAllText(settings, File.ReadAllText(settings).Replace("<Flow>hardware</Flow>", "<Flow>XonXoff</Flow>"))
+        again = Ui.Run(Function() New RalnoBex.frmConnect)
+        File.WriteAllText(settings, File.ReadAllText(settings).Replace("<Flow>XonXoff</Flow>", "<Flow>none</Flow>"))
+        Ui.Run(Sub()
+                   again.Show()
+                   again.Close()
+                   again.Dispose()
+               End Sub)
+        Assert.Contains("<Flow>XonXoff</Flow>", File.ReadAllText(settings))
     End Sub
 
     <Fact>
