@@ -243,7 +243,7 @@ Public Class frmConnect
     Private Sub RefreshCTRLfromPortcurrent()
         Dim objPort As clsPortConfig = port
         txtTMOut.Text = objPort.TMOut.ToString
-        cmbBaudrate.SelectedIndex = objPort.Baudrate(clsPortConfig.enmMode.Control)
+        cmbBaudrate.SelectedIndex = objPort.BaudRate(clsPortConfig.enmMode.Control)
         cmbDataBit.SelectedIndex = objPort.DataBit(clsPortConfig.enmMode.Control)
         cmbParity.SelectedIndex = objPort.Parity
         cmbStopBit.SelectedIndex = objPort.StopBit(clsPortConfig.enmMode.Control)
@@ -345,11 +345,11 @@ Public Class frmConnect
     ''' portBaud at least 6. On success the port is left open at the matching settings for ReadCnf.
     ''' </summary>
     Private Function ScanBaudRate() As Boolean
-        Dim i16baud(3) As Int32, strSend As String, strRead As String
+        Dim intLowBaud(3) As Int32, strSend As String, strRead As String
         ToolStripStatusLabel3.Text = "Scanning  BoundRade  Please Wait"
         ' These four rates are tried only in the last stage, after every rate in portBaud has
         ' failed for every line setting.
-        i16baud(0) = 2400 : i16baud(1) = 1200 : i16baud(2) = 600 : i16baud(3) = 300
+        intLowBaud(0) = 2400 : intLowBaud(1) = 1200 : intLowBaud(2) = 600 : intLowBaud(3) = 300
         'Scan port is limit.
         'if you device cann't detect, please add scan port code in here with change i loop the code.(see in the loop ask portBaud) 
         If OpenPortToScanComm(portBaud(0)(clsPortConfig.enmMode.Device), portDaPaSp(0)) = False Then
@@ -404,12 +404,12 @@ Public Class frmConnect
         ' you can change the code to double check agine.
         For i1 = 0 To 11
             For x1 = 0 To 3
-                If OpenPortToScanComm(i16baud(x1), portDaPaSp(i1)) = False Then
+                If OpenPortToScanComm(intLowBaud(x1), portDaPaSp(i1)) = False Then
                     ShowTssl("Can't Open port")
                     Return False
                 End If
 
-                ToolStripStatusLabel3.Text = "Scan :  BaudRate = " & i16baud(x1) & " , Data = " + portDaPaSp(i1).DataBit(clsPortConfig.enmMode.Device).ToString _
+                ToolStripStatusLabel3.Text = "Scan :  BaudRate = " & intLowBaud(x1) & " , Data = " + portDaPaSp(i1).DataBit(clsPortConfig.enmMode.Device).ToString _
                     + " , Parity = " + portDaPaSp(i1).Parity.ToString + " , StopBit = " + portDaPaSp(i1).StopBit(clsPortConfig.enmMode.Device).ToString
                 strSend = "at"
                 strRead = SendCommand(strSend, 500) : Application.DoEvents()
@@ -641,7 +641,7 @@ Public Class frmConnect
             End With
             With dataINI.Serial
                 txtTMOut.Text = .TMOut.ToString
-                cmbBaudrate.SelectedIndex = .Baudrate(clsPortConfig.enmMode.Control)
+                cmbBaudrate.SelectedIndex = .BaudRate(clsPortConfig.enmMode.Control)
                 cmbDataBit.SelectedIndex = .DataBit(clsPortConfig.enmMode.Control)
                 cmbParity.SelectedIndex = .Parity
                 cmbStopBit.SelectedIndex = .StopBit(clsPortConfig.enmMode.Control)
@@ -746,10 +746,10 @@ Public Class frmConnect
     Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
         pnlBase.Enabled = False : Me.Cursor = Cursors.WaitCursor
         Try
-            Dim portBackup As clsPortConfig = GetPortFromCTRL()
+            Dim newConfig As clsPortConfig = GetPortFromCTRL()
             If Not OpenSerialPort(port) Then Exit Sub
             If Not DisableEcho() Then Exit Sub
-            If SetModemConfig(portBackup) Then
+            If SetModemConfig(newConfig) Then
                 MessageBox.Show("Write Config Successful.", "Write Config - " + frmMain.ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 ShowTssl("Write Config Successful.")
             End If
@@ -1438,14 +1438,14 @@ Public Class frmConnect
 
             With frmChkSignal1
                 .ShowSignalLevel(0)
-                Dim strSnd As String = SendCommand("at+csq", 1000)
+                Dim strRead As String = SendCommand("at+csq", 1000)
                 ' Under 3GPP TS 27.007, the first +CSQ value runs from 0 to 31, and 99 means the
                 ' signal is unknown.
-                If strSnd.Length > 0 AndAlso strSnd.EndsWith(vbCrLf & "OK" & vbCrLf) Then
+                If strRead.Length > 0 AndAlso strRead.EndsWith(vbCrLf & "OK" & vbCrLf) Then
                     ' The first value is the text after "CSQ: " up to the first comma.
-                    strSnd = Split(strSnd, "CSQ: ")(1)
-                    Dim u_16AsuSgn As Integer = Integer.Parse(strSnd.Split(",")(0))
-                    Select Case u_16AsuSgn
+                    strRead = Split(strRead, "CSQ: ")(1)
+                    Dim intAsuSgn As Integer = Integer.Parse(strRead.Split(",")(0))
+                    Select Case intAsuSgn
                         Case 99
                             .lblSgn.Text = "Not Detectable"
                         Case Is < 2
@@ -1457,7 +1457,7 @@ Public Class frmConnect
                             ' For example, 15 gives 15 / 30 = 0.5, shown as "50.0 %" with the bar
                             ' at 50. A value of 30 gives 100 %. A value of 0 or 1 leaves the bar
                             ' at the 0 set above.
-                            Dim _percentSgn As Double = u_16AsuSgn / 30
+                            Dim _percentSgn As Double = intAsuSgn / 30
                             .lblSgn.Text = Format(_percentSgn, "0.0 %")
                             .ShowSignalLevel(CInt(_percentSgn * 100))
                     End Select
@@ -1507,7 +1507,7 @@ Public Class frmConnect
         pnlBase.Enabled = False : Me.Cursor = Cursors.WaitCursor
 
         Try
-            Dim DojAAIS As String = "check additional service"
+            Dim strService As String = "check additional service"
             Select Case cmbCon.SelectedIndex
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
@@ -1523,18 +1523,18 @@ Public Class frmConnect
                 strSend = "at+cusd=1," & Chr(34) & "*139#" & Chr(34)
                 strRead = SendCommand(strSend, 3000)
                 If Not strRead.EndsWith(vbCrLf & "OK" & vbCrLf) Then
-                    MessageBox.Show("Can't check additional service.", DojAAIS, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show("Can't check additional service.", strService, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Exit Sub
                 End If
                 strRead = ReadCommand(20000, vbCrLf)
                 If strRead.Contains("+CUSD:") Then
-                    MessageBox.Show(strRead.Split(Chr(34))(1), DojAAIS, MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    ShowTssl(DojAAIS + " succeeded.")
+                    MessageBox.Show(strRead.Split(Chr(34))(1), strService, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    ShowTssl(strService + " succeeded.")
                 Else
-                    MessageBox.Show("Can't " + DojAAIS + ".", DojAAIS, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show("Can't " + strService + ".", strService, MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
             Catch ex As Exception
-                MessageBox.Show("Error! Can't " + DojAAIS + ".", DojAAIS, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                MessageBox.Show("Error! Can't " + strService + ".", strService, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error! Sub btnAdsAIS_Click() - " + frmMain.ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Error)

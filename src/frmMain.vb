@@ -4,12 +4,12 @@ Public Class frmMain
 
 
     Public ProgramName As String = "RalnoBex"
-    Private InitialFileHelp As String = "RalnoBex_Document.pdf"
+    Private HelpFileName As String = "RalnoBex_Document.pdf"
     Private DataTempFile As String = "DataTempFile.csv"
     Public Data As New clsData
 
     Private frmCon As frmConnect
-    Private WithEvents mtimer2 As New Timer
+    Private WithEvents tmrRecvTmOut As New Timer
 
 #Region "Dim for Receive SMS"
     Private thdAddDgvSMSDelegate As AddDgvSMSDelegate
@@ -135,7 +135,7 @@ Public Class frmMain
 
     Private Sub frmMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        mtimer2.Interval = 5000
+        tmrRecvTmOut.Interval = 5000
 
         ' frmCon is created here, not in New, so it is Nothing until Load runs. Closing handlers
         ' and menu items dereference it.
@@ -182,8 +182,8 @@ Public Class frmMain
         If thdRefreshDebugDelegate Is Nothing Then Exit Sub
         ' Turning the timer off and on restarts its 5 second count with every chunk. If no full
         ' package arrives in that time, mtimer2_Tick empties the buffer.
-        mtimer2.Enabled = False
-        mtimer2.Enabled = True
+        tmrRecvTmOut.Enabled = False
+        tmrRecvTmOut.Enabled = True
 
         Dim startat As Integer
         Dim stopat As Integer
@@ -211,7 +211,7 @@ Public Class frmMain
             mReceived = mReceived.Substring(stopat + 2)
             ' A complete package stops the timeout so the Tick handler does not clear the buffer,
             ' unless part of another package is still waiting.
-            mtimer2.Enabled = (mReceived <> "")
+            tmrRecvTmOut.Enabled = (mReceived <> "")
             RaiseEvent SMS_incomming(mPackage)
         Loop
 
@@ -222,14 +222,14 @@ Public Class frmMain
 #Region "Save & Load File"
 
     Private Function SaveDataFile(ByVal NewSMS As clsSMS) As Boolean
-        Dim utf8WithoutBom As Text.Encoding
+        Dim fileEncoding As Text.Encoding
         Dim xPath As String
         Dim xFile_Name As String
         Dim objWriter As IO.StreamWriter
         Try
             ' Files are written and read in the windows-874 code page. The reader and writer must
             ' use the same encoding.
-            utf8WithoutBom = System.Text.Encoding.GetEncoding("windows-874")
+            fileEncoding = System.Text.Encoding.GetEncoding("windows-874")
             ' The file is named from the day the message is received, not from its timestamp. A
             ' message sent before midnight but received after goes into the next day's file.
             xFile_Name = Now.Date.ToString("yyyy-MM-dd", clsFunc.f_Cul)
@@ -237,7 +237,7 @@ Public Class frmMain
 
             If IO.File.Exists(xPath) Then
                 ' Append to Exist File.
-                objWriter = New IO.StreamWriter(New IO.FileStream(xPath, FileMode.Append), utf8WithoutBom)
+                objWriter = New IO.StreamWriter(New IO.FileStream(xPath, FileMode.Append), fileEncoding)
                 Try
                     With NewSMS
                         objWriter.WriteLine(.DateTime.ToString("yyyy/MM/dd HH:mm:ss", clsFunc.f_Cul) & ",""" & .Sender & """,""" & .Message & """")
@@ -252,7 +252,7 @@ Public Class frmMain
                 End Try
             Else
                 'Create New File.
-                objWriter = New IO.StreamWriter(New IO.FileStream(xPath, FileMode.Create), utf8WithoutBom)
+                objWriter = New IO.StreamWriter(New IO.FileStream(xPath, FileMode.Create), fileEncoding)
                 Try
                     ' The header line is written only when the day's file is created.
                     objWriter.WriteLine("Date/Time,Sender,Message")
@@ -393,8 +393,8 @@ Public Class frmMain
 
 #Region "Others"
 
-    Private Sub mtimer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mtimer2.Tick
-        mtimer2.Enabled = False
+    Private Sub mtimer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRecvTmOut.Tick
+        tmrRecvTmOut.Enabled = False
         ' The Tick handler reads whatever is still in the port and logs it, and the partial buffer
         ' is dropped.
         Console.WriteLine("(" & Now.ToString & ") TimeOut: " & frmCon.SerialPort1.ReadExisting())
@@ -416,7 +416,7 @@ Public Class frmMain
 
         Dim xPath As String
         Dim xFile_Name As String
-        Dim utf8WithoutBom As System.Text.Encoding
+        Dim fileEncoding As System.Text.Encoding
         Dim objReader As IO.StreamReader
 
         ' Only today's file is read, named from the current date as yyyy-MM-dd.csv. If it does not
@@ -424,8 +424,8 @@ Public Class frmMain
         xFile_Name = Now.Date.ToString("yyyy-MM-dd", clsFunc.f_Cul)
         xPath = txtDesPath.Text & "\" & xFile_Name & ".csv"
         If IO.File.Exists(xPath) Then
-            utf8WithoutBom = System.Text.Encoding.GetEncoding("windows-874")
-            objReader = New IO.StreamReader(New IO.FileStream(xPath, FileMode.Open), utf8WithoutBom)
+            fileEncoding = System.Text.Encoding.GetEncoding("windows-874")
+            objReader = New IO.StreamReader(New IO.FileStream(xPath, FileMode.Open), fileEncoding)
             Try
                 objReader.ReadLine() ' Read Header
 
@@ -564,7 +564,7 @@ LabelReady:
                 thdAddDgvSMSDelegate = Nothing
                 thdRefreshDebugDelegate = Nothing
                 ' The port is closed, so the timeout has nothing left to read.
-                mtimer2.Enabled = False
+                tmrRecvTmOut.Enabled = False
 
 
             End If
@@ -766,9 +766,9 @@ LabelCloseAll:
     Friend Function LoadDataFile(ByVal path As String) As Collection
         Dim xcolSMSs As New Collection
         If System.IO.File.Exists(path) Then
-            Dim utf8WithoutBom As System.Text.Encoding = System.Text.Encoding.GetEncoding("windows-874")
+            Dim fileEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding("windows-874")
 
-            Dim objReader As IO.StreamReader = New IO.StreamReader(New IO.FileStream(path, FileMode.Open), utf8WithoutBom)
+            Dim objReader As IO.StreamReader = New IO.StreamReader(New IO.FileStream(path, FileMode.Open), fileEncoding)
             Try
                 objReader.ReadLine() ' Read Header
                 Dim xFull As String = objReader.ReadToEnd
@@ -886,7 +886,7 @@ LabelCloseAll:
     Private Sub tsmiViewHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiViewHelp.Click
         Try
             Dim xcmd As New Process
-            xcmd.StartInfo.FileName = GetAppPath() & "\Help\" & InitialFileHelp
+            xcmd.StartInfo.FileName = GetAppPath() & "\Help\" & HelpFileName
 
             xcmd.Start()
         Catch ex As Exception
