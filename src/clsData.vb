@@ -105,7 +105,6 @@ Public Class clsData
                 Return False
             End If
 
-            Value = ""
             Value = ReadTag("ZALDEDOR", "HeaderFile", "Product")
             If Not Product = Value Then
                 MessageBox.Show("This file isn't compatible with " & Product & ".", "Warning - " & frmMain.ProgramName, MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -128,14 +127,12 @@ Public Class clsData
                 Return False
             End If
 
-            NumberOfRecipient = 0
             ReadTemp = New String() {"ZALDEDOR", "Recipient", "Number_of_Recipient"}
             NumberOfRecipient = Integer.Parse(ReadTag(ReadTemp))
             ' The list is cleared only after the header checks and the count pass, so a rejected
             ' file leaves the old list in place.
             m_Recps.Clear()
 
-            text = ""
             For i As Integer = 0 To NumberOfRecipient - 1
                 ' Entries are found by their Order attribute, not by position, so Order must run
                 ' from 0 to count-1 as ExportRecpFile writes it. A missing entry adds Nothing to

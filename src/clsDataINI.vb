@@ -170,7 +170,7 @@ Public Class clsDataINI
                         ' write the name (for example "_115200") rather than 5.
                         AddXmlNode("BaudRate", CType(.BaudRate(clsPortConfig.enmMode.Direct), clsPortConfig.enmBaudRate).ToString)
                         AddXmlNode("DataBit", CType(.DataBit(clsPortConfig.enmMode.Direct), clsPortConfig.enmDataLength).ToString)
-                        AddXmlNode("Parity", CType(.Parity, clsPortConfig.enmParity).ToString)
+                        AddXmlNode("Parity", .Parity.ToString)
                         AddXmlNode("StopBit", CType(.StopBit(clsPortConfig.enmMode.Direct), clsPortConfig.enmStopBit).ToString)
                         AddXmlNode("Flow", CType(.Flow(clsPortConfig.enmMode.Direct), clsPortConfig.enmFlow).ToString)
                     End With
@@ -182,7 +182,7 @@ Public Class clsDataINI
                         AddXmlNode("Comm", .Comm.ToString)
                         AddXmlNode("BaudRate", CType(.BaudRate(clsPortConfig.enmMode.Direct), clsPortConfig.enmBaudRate).ToString)
                         AddXmlNode("DataBit", CType(.DataBit(clsPortConfig.enmMode.Direct), clsPortConfig.enmDataLength).ToString)
-                        AddXmlNode("Parity", CType(.Parity, clsPortConfig.enmParity).ToString)
+                        AddXmlNode("Parity", .Parity.ToString)
                         AddXmlNode("StopBit", CType(.StopBit(clsPortConfig.enmMode.Direct), clsPortConfig.enmStopBit).ToString)
                         AddXmlNode("Flow", CType(.Flow(clsPortConfig.enmMode.Direct), clsPortConfig.enmFlow).ToString)
                     End With
@@ -201,7 +201,7 @@ Public Class clsDataINI
                     i = 0
                     For Each strRecp In Data.Recps
                         .WriteStartElement("Recp")
-                        .WriteAttributeString(Nothing, "Order", Nothing, i.ToString())
+                        .WriteAttributeString("Order", i.ToString())
                         AddXmlNode("Phone", strRecp)
                         .WriteEndElement()
 

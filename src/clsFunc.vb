@@ -41,7 +41,7 @@ Public Class clsFunc
         End If
         Sender = PDU.Substring(10, Count2Sender)
         Sender = clsFunc.Swap2Str(Sender)
-        Sender = Sender.TrimEnd(New Char(0) {"F"c})
+        Sender = Sender.TrimEnd("F"c)
 
         DataPDU.TelNumber = Sender
         ' For example a padded count of 12 puts the length byte at char 28.
@@ -85,8 +85,7 @@ Public Class clsFunc
         Dim EncodeMsg As String = clsFunc.EncodeUnicode(message)
         ' For example "Hi" gives "00480069": 8 hex chars, 4 octets, written as "04".
         Dim TextCount As Int32 = CInt(EncodeMsg.Length / 2)
-        Dim PDUHex As String = "001100" & Hex(TelLength).PadLeft(2, "0"c) & "91" & swapTel & "0008AA" & Hex(TextCount).PadLeft(2, "0"c) & EncodeMsg
-        Return PDUHex
+        Return "001100" & Hex(TelLength).PadLeft(2, "0"c) & "91" & swapTel & "0008AA" & Hex(TextCount).PadLeft(2, "0"c) & EncodeMsg
     End Function
 
     ''' <summary>
@@ -119,8 +118,7 @@ Public Class clsFunc
             x += 1
         Next
 
-        Dim result As String = uni.GetString(byText)
-        Return result
+        Return uni.GetString(byText)
     End Function
 
     ''' <summary>
@@ -141,8 +139,7 @@ Public Class clsFunc
             x += 1
         Next
 
-        Dim result As String = encAcsII.GetString(Encoding.Convert(Encoding.BigEndianUnicode, encAcsII, byText))
-        Return result
+        Return encAcsII.GetString(Encoding.Convert(Encoding.BigEndianUnicode, encAcsII, byText))
     End Function
 
 End Class
@@ -325,7 +322,7 @@ Public Class clsPortConfig
                 Case enmMode.Control, enmMode.Direct
                     m_BaudRate = CType(value, enmBaudRate)
                 Case enmMode.Device
-                    Select Case CInt(value)
+                    Select Case value
                         Case 4800 : m_BaudRate = enmBaudRate._4800
                         Case 9600 : m_BaudRate = enmBaudRate._9600
                         Case 19200 : m_BaudRate = enmBaudRate._19200

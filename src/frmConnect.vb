@@ -103,7 +103,6 @@ Public Class frmConnect
     Public Sub RefreshCmbUSB()
         Try
             frmPortUSB1.cmbSelect.Items.Clear()
-            Dim nvList_u As New List(Of String)()
             Dim nvList_All As New List(Of String)()
             Dim nvList_Act As New List(Of String)()
             Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey(clsPortConfig.USBkey)
@@ -241,15 +240,13 @@ Public Class frmConnect
     ''' and flow 0 to 1. Anything else throws.
     ''' </summary>
     Private Sub RefreshCTRLfromPortcurrent()
-        Dim objPort As clsPortConfig = port
-        txtTMOut.Text = objPort.TMOut.ToString
-        cmbBaudrate.SelectedIndex = objPort.BaudRate(clsPortConfig.enmMode.Control)
-        cmbDataBit.SelectedIndex = objPort.DataBit(clsPortConfig.enmMode.Control)
-        cmbParity.SelectedIndex = objPort.Parity
-        cmbStopBit.SelectedIndex = objPort.StopBit(clsPortConfig.enmMode.Control)
-        cmbFlow.SelectedIndex = objPort.Flow(clsPortConfig.enmMode.Control)
-        chkAutoBaud.Checked = objPort.isAutoBaudRate
-        objPort = Nothing
+        txtTMOut.Text = port.TMOut.ToString
+        cmbBaudrate.SelectedIndex = port.BaudRate(clsPortConfig.enmMode.Control)
+        cmbDataBit.SelectedIndex = port.DataBit(clsPortConfig.enmMode.Control)
+        cmbParity.SelectedIndex = port.Parity
+        cmbStopBit.SelectedIndex = port.StopBit(clsPortConfig.enmMode.Control)
+        cmbFlow.SelectedIndex = port.Flow(clsPortConfig.enmMode.Control)
+        chkAutoBaud.Checked = port.isAutoBaudRate
     End Sub
     ''' <summary>
     ''' With exactly one port found it is used without asking. With several the user picks one, and
@@ -879,8 +876,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
 
             Dim frmAnsx As New frmAns, Cap As String = "Set AutoAnswer - " & frmMain.ProgramName
@@ -919,8 +915,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1015,8 +1010,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1055,8 +1049,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1114,8 +1107,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1156,8 +1148,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1196,8 +1187,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1245,8 +1235,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
 
             If Not DisableEcho() Then Exit Sub
@@ -1290,7 +1279,6 @@ Public Class frmConnect
                             ShowTssl("Check SMS succeeded.")
                             Exit Sub
                         Else
-                            strMg2 = ""
                             strMg = clsFunc.DecodeUnicode(strMg.Substring(12))
                             strMg2 = strMg
                             UpdateDebugInterface(strMg)
@@ -1344,8 +1332,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
 
             If Not DisableEcho() Then Exit Sub
@@ -1380,7 +1367,6 @@ Public Class frmConnect
                             ShowTssl("Check GPRS succeeded.")
                             Exit Sub
                         Else
-                            strMg2 = ""
                             strMg = clsFunc.DecodeUnicode(strMg.Substring(12))
                             strMg2 = strMg
                             UpdateDebugInterface(strMg)
@@ -1430,11 +1416,9 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             Dim frmChkSignal1 As New frmChkSignal
-            Dim Cap As String = "Check Signal - " & frmMain.ProgramName
 
             With frmChkSignal1
                 .ShowSignalLevel(0)
@@ -1512,8 +1496,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
             If Not DisableEcho() Then Exit Sub
             If Not SetPCchar() Then Exit Sub
@@ -1552,8 +1535,7 @@ Public Class frmConnect
                 Case clsDataINI.enmTypCon.USB
                     If Not OpenUSBPort() Then Exit Sub
                 Case clsDataINI.enmTypCon.Serial
-                    Dim _portBackup As clsPortConfig = GetPortFromCTRL()
-                    If Not OpenSerialPort(_portBackup) Then Exit Sub
+                    If Not OpenSerialPort(GetPortFromCTRL()) Then Exit Sub
             End Select
 
             If Not DisableEcho() Then Exit Sub
@@ -1587,7 +1569,6 @@ Public Class frmConnect
                             ShowTssl("Check SMS succeeded.")
                             Exit Sub
                         Else
-                            strMg2 = ""
                             strMg = clsFunc.DecodeUnicode(strMg.Substring(12))
                             strMg2 = strMg
                             UpdateDebugInterface(strMg)

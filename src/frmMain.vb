@@ -702,12 +702,11 @@ LabelCloseAll:
     Private Sub dgvRecp_CellContentClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvRecp.CellContentClick
         ' A click on the header row has index -1 and is ignored.
         If e.RowIndex < 0 Then Exit Sub
-        Dim xCol As Integer = e.ColumnIndex
-        Select Case xCol
+        Select Case e.ColumnIndex
             ' Column 2 is the Remove button column. Recps is a 1-based Collection, so row index 0
             ' removes item 1.
             Case 2
-                Data.Recps.Remove(Index:=CInt(e.RowIndex) + 1)
+                Data.Recps.Remove(Index:=e.RowIndex + 1)
                 ' The list is saved and then the grid rebuilt, so the row numbers stay in a
                 ' continuous sequence after a removal.
                 frmCon.SaveInitialFile()
