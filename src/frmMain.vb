@@ -703,9 +703,9 @@ LabelCloseAll:
         ' A click on the header row has index -1 and is ignored.
         If e.RowIndex < 0 Then Exit Sub
         Select Case e.ColumnIndex
-            ' Column 2 is the Remove button column. Recps is a 1-based Collection, so row index 0
+            ' cRemove is the Remove button column. Recps is a 1-based Collection, so row index 0
             ' removes item 1.
-            Case 2
+            Case cRemove.Index
                 Data.Recps.Remove(Index:=e.RowIndex + 1)
                 ' The list is saved and then the grid rebuilt, so the row numbers stay in a
                 ' continuous sequence after a removal.
@@ -843,7 +843,7 @@ LabelCloseAll:
 
                 ' The viewer reads a copy in the program folder, not the selected file. The copy
                 ' is deleted after the viewer closes.
-                DataTempFile_Path = GetAppPath() & "\" & "DataTempFile.csv"
+                DataTempFile_Path = GetAppPath() & "\" & DataTempFile
                 If CopyFile(ofdl1.FileName, DataTempFile_Path) Then
                     ' ----- Copy file complete. ------- '
                     Dim xView As New frmViewData(DataTempFile_Path)
