@@ -181,7 +181,7 @@ Public Class clsPortConfig
     Public m_isAutoBaudRate As Boolean
 
 
-    Public Shared USBkey As String = "SYSTEM\\CurrentControlSet\\Enum\\USB\\Vid_114f&Pid_1234"
+    Public Shared USBkey As String = "SYSTEM\CurrentControlSet\Enum\USB\Vid_114f&Pid_1234"
 
     Sub New()
         SetNewConfig()

@@ -68,7 +68,7 @@ Public Class frmConnect
     Private Sub RefreshCmbSerial()
         Try
             Dim colComsActive As New Collection()
-            Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("HARDWARE\\DEVICEMAP\\SERIALCOMM")
+            Dim key As RegistryKey = Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM")
             Dim vNameAct As String, vName As String
             For Each vNameAct In key.GetValueNames()
                 ' USB serial ports are left out of this list. RefreshCmbUSB lists them for the USB
@@ -115,7 +115,7 @@ Public Class frmConnect
             For Each vName In key.GetSubKeyNames
                 nvList_All.Add(vName)
             Next
-            keyAct = Registry.LocalMachine.OpenSubKey("HARDWARE\\DEVICEMAP\\SERIALCOMM")
+            keyAct = Registry.LocalMachine.OpenSubKey("HARDWARE\DEVICEMAP\SERIALCOMM")
             For Each vNameAct In keyAct.GetValueNames()
                 If vNameAct.Contains("\Device\USBSER") Then
                     nvList_Act.Add(keyAct.GetValue(vNameAct).ToString())
