@@ -126,7 +126,7 @@ Public Class clsFunc
     ''' Characters outside that code page become its fallback character.
     ''' </summary>
     Public Shared Function DecodeUnicodeToAscii(ByVal strIn As String) As String
-        Dim encAcsII As Encoding = Encoding.GetEncoding("windows-874")
+        Dim enc874 As Encoding = Encoding.GetEncoding("windows-874")
         Dim carUnicode As Char() = strIn.ToCharArray()
         Dim byText((strIn.Length() / 2) - 1) As Byte
 
@@ -139,7 +139,7 @@ Public Class clsFunc
             x += 1
         Next
 
-        Return encAcsII.GetString(Encoding.Convert(Encoding.BigEndianUnicode, encAcsII, byText))
+        Return enc874.GetString(Encoding.Convert(Encoding.BigEndianUnicode, enc874, byText))
     End Function
 
 End Class

@@ -225,10 +225,10 @@ Public Class frmConnect
             Return False
         End Try
     End Function
-    Public Function OpenSerialPort(ByVal clsPortCFG As clsPortConfig) As Boolean
+    Public Function OpenSerialPort(ByVal objPortCFG As clsPortConfig) As Boolean
         ' The config's default indexer in Device mode gives the baud rate. The reply to the first
         ' "at" below is not checked.
-        If OpenPortToScanComm(clsPortCFG(clsPortConfig.enmMode.Device), clsPortCFG) = False Then
+        If OpenPortToScanComm(objPortCFG(clsPortConfig.enmMode.Device), objPortCFG) = False Then
             Return False
         End If
         SendCommand("at")
