@@ -181,7 +181,7 @@ Public Class frmMain
         ' A call that was queued before Disconnect finds the port closed and the delegates gone.
         If thdRefreshDebugDelegate Is Nothing Then Exit Sub
         ' Turning the timer off and on restarts its 5 second count with every chunk. If no full
-        ' package arrives in that time, mtimer2_Tick empties the buffer.
+        ' package arrives in that time, tmrRecvTmOut_Tick empties the buffer.
         tmrRecvTmOut.Enabled = False
         tmrRecvTmOut.Enabled = True
 
@@ -393,7 +393,7 @@ Public Class frmMain
 
 #Region "Others"
 
-    Private Sub mtimer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRecvTmOut.Tick
+    Private Sub tmrRecvTmOut_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrRecvTmOut.Tick
         tmrRecvTmOut.Enabled = False
         ' The Tick handler reads whatever is still in the port and logs it, and the partial buffer
         ' is dropped.
